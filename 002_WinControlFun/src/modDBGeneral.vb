@@ -1,0 +1,50 @@
+Module modDBGeneral
+
+    Public localConnectionString As String = "server=localhost;database=32X;" & _
+        "uid=sa;pwd=;"
+
+    ''' <summary>
+    ''' DBNull, Nothing and "" all give "", as does any value that cannot convert to String. DBNull
+    ''' gives "", "WA" gives "WA".
+    ''' </summary>
+    Public Function CheckNull(ByVal Value As Object) As String
+        Dim bolTrue As Boolean
+        bolTrue = True
+
+        Try
+            If IsDBNull(Value) = bolTrue Then
+                CheckNull = ""
+            Else
+                If Len(Value) = 0 Then
+                    CheckNull = ""
+                Else
+                    CheckNull = CType(Value, String)
+                End If
+            End If
+
+        Catch ex As Exception
+            CheckNull = ""
+        End Try
+    End Function
+    ''' <summary>
+    ''' True only when Value holds something. Nothing and DBNull both give False.
+    ''' </summary>
+    Public Function CheckNothing(ByVal Value As Object) As Boolean
+
+        Dim bolTrue As Boolean
+        bolTrue = True
+
+        Try
+            CheckNothing = True
+            If IsNothing(Value) = bolTrue Then
+                CheckNothing = False
+            ElseIf IsDBNull(Value) = bolTrue Then
+                CheckNothing = False
+            End If
+
+        Catch ex As Exception
+            CheckNothing = False
+        End Try
+    End Function
+
+End Module
