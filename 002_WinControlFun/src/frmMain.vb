@@ -25,7 +25,7 @@ Public Class frmMain
 
 
         Try
-            objTestData = New SqlDataAdapter(SQL, ConnectionString)      'Instantiate the SqlDataAdapter object with the SQL and connection
+            objTestData = New SqlDataAdapter(SQL, localConnectionString)      'Instantiate the SqlDataAdapter object with the SQL and connection
 
             ' Callers read the result as Tables("Table1").
             objTestData.Fill(dsData, "Table1")

@@ -1,0 +1,31 @@
+Imports System.Data.SqlClient
+Imports System.IO
+Imports WinControlFun
+Imports Xunit
+
+' Jobs 2 and 3, against the stand-in SQL Server started here once with Northwind.sql.
+Public Class DatabaseTests
+
+    Shared Sub New()
+        SqlServer.Server.Start({Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "../../../../002_WinControlFun/src/Northwind.sql")})
+    End Sub
+
+    <Fact>
+    Public Sub RunSQLWithDataSetFillsTable1()
+        Using form As New frmMain
+            Dim table = form.RunSQLWithDataSet("SELECT 'WA' AS Region UNION ALL SELECT NULL").Tables("Table1")
+            Assert.Equal("WA", table.Rows(0)("Region"))
+            Assert.Equal(DBNull.Value, table.Rows(1)("Region"))
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub RunSQLWithDataSetWrapsTheFailure()
+        Using form As New frmMain
+            Dim failure = Assert.Throws(Of Exception)(Function() form.RunSQLWithDataSet("SELEC Region"))
+            Assert.Equal("An exception occured in RunSQLWithDataSet", failure.Message)
+            Assert.IsType(Of SqlException)(failure.InnerException)
+        End Using
+    End Sub
+
+End Class
