@@ -11,6 +11,21 @@ Public Class DatabaseTests
     End Sub
 
     <Fact>
+    Public Sub SelectingCustomerShowsItsRegion()
+        Using form = FormTests.ShownForm()
+            form.ListBox1.SelectedIndex = 2
+            Assert.Equal("BOTTM", form.StatusBar1.Text)
+            Assert.Equal("BC", form.txtRegion.Text)
+            Assert.Equal("BC", form.txtRegionNoNull.text)
+            form.ListBox1.SelectedIndex = 0
+            Assert.Equal("ALFKI", form.StatusBar1.Text)
+            Assert.Equal("", form.txtRegion.Text)
+            Assert.Equal("", form.txtRegionNoNull.text)
+            Assert.Null(form.GetCustomerRegion("NONE"))
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub RunSQLWithDataSetFillsTable1()
         Using form As New frmMain
             Dim table = form.RunSQLWithDataSet("SELECT 'WA' AS Region UNION ALL SELECT NULL").Tables("Table1")

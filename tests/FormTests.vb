@@ -8,7 +8,7 @@ Imports Xunit
 ' Jobs 1 and 4-8: the real frmMain, shown, driven through its controls as a user does.
 Public Class FormTests
 
-    Private Shared Function ShownForm() As frmMain
+    Friend Shared Function ShownForm() As frmMain
         Dim form As New frmMain
         form.Show()
         Return form
