@@ -2,7 +2,7 @@ Imports System.Data.SqlClient
 Imports System.Data.OleDb
 
 Public Class frmMain
-    Private ConnectionString As String = "Provider=SQLOLEDB;Data Source=localhost;Initial Catalog=Northwind;uid=sa;pwd=;"
+    Private ConnectionString As String = System.Configuration.ConfigurationManager.ConnectionStrings("ConnectionString").ConnectionString
 
 #Region " Windows Form Designer generated code "
 
@@ -56,9 +56,11 @@ Public Class frmMain
         thiscommand.Connection.Open()
         ' ExecuteScalar gives Nothing when no customer matches and DBNull when Region is null.
         ' Both are returned as they are.
-        RegionR = thiscommand.ExecuteScalar
-
-        thisconnection.Close()
+        Try
+            RegionR = thiscommand.ExecuteScalar
+        Finally
+            thisconnection.Close()
+        End Try
         thisconnection = Nothing
         Return RegionR
 

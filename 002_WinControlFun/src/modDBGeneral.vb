@@ -1,7 +1,6 @@
 Module modDBGeneral
 
-    Public localConnectionString As String = "server=localhost;database=32X;" & _
-        "uid=sa;pwd=;"
+    Public localConnectionString As String = System.Configuration.ConfigurationManager.ConnectionStrings("localConnectionString").ConnectionString
 
     ''' <summary>
     ''' DBNull, Nothing and "" all give "", as does any value that cannot convert to String. DBNull
