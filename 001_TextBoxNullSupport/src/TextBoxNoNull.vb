@@ -26,14 +26,11 @@ Public Class TextBoxNoNull
             Return txtBoxStandard.Text
         End Get
         Set(ByVal Value As Object)
-            'local variable errorcheck
-            Dim errordata As Boolean = True
-
             ' Any failure while reading or converting Value is caught and its message shown in
             ' the box, so the caller never sees the exception.
             Try
                 ' DBNull is tested first so database nulls show as blank text.
-                If IsDBNull(Value) = errordata Then
+                If IsDBNull(Value) Then
                     'check for the condition dbnull, allow text to be assigned empty string
                     txtBoxStandard.Text = ""
                 Else
@@ -57,11 +54,8 @@ Public Class TextBoxNoNull
     End Property
 
     Private Sub TextBoxNoNull_Resize(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Resize
-        Dim thiscontrol As System.Windows.Forms.UserControl
-        ' This only handles MyBase.Resize, so sender is always this control.
-        thiscontrol = CType(sender, System.Windows.Forms.UserControl)
-        Me.txtBoxStandard.Width = thiscontrol.Width
-        Me.txtBoxStandard.Height = thiscontrol.Height
+        Me.txtBoxStandard.Width = Me.Width
+        Me.txtBoxStandard.Height = Me.Height
     End Sub
 
     Private Sub TextBoxNoNull_Layout(ByVal sender As System.Object, ByVal e As System.Windows.Forms.LayoutEventArgs) Handles MyBase.Layout

@@ -76,7 +76,7 @@ Public Class frmMain
 
     Private Sub ListBox1_SelectedValueChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles ListBox1.SelectedValueChanged
         Dim ItemIndex As Integer
-        ItemIndex = ListBox1.SelectedIndices(0).ToString
+        ItemIndex = ListBox1.SelectedIndices(0)
         StatusBar1.Text = ListBox1.Items(ItemIndex).ToString
         Try
             txtRegionNoNull.text = GetCustomerRegion(ListBox1.Items(ItemIndex).ToString)
@@ -100,13 +100,9 @@ Public Class frmMain
     End Sub
 
     Private Sub cmdSetChecksToNull_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles cmdSetChecksToNull.Click
-        Dim thisvalue As Object
-        Dim NullValue As Object = DBNull.Value
-        thisvalue = NullValue
-
         ' Assigns DBNull rather than a Boolean. The outcome depends on checkNoNull's Checked
         ' property.
-        CheckNoNull1.Checked = thisvalue
+        CheckNoNull1.Checked = DBNull.Value
         ' Toggling box 2 raises its CheckedChanged after box 1's, so the status bar ends up
         ' showing box 2.
         If CheckNoNull2.Checked = True Then

@@ -7,11 +7,8 @@ Module modDBGeneral
     ''' gives "", "WA" gives "WA".
     ''' </summary>
     Public Function CheckNull(ByVal Value As Object) As String
-        Dim bolTrue As Boolean
-        bolTrue = True
-
         Try
-            If IsDBNull(Value) = bolTrue Then
+            If IsDBNull(Value) Then
                 CheckNull = ""
             Else
                 If Len(Value) = 0 Then
@@ -30,14 +27,11 @@ Module modDBGeneral
     ''' </summary>
     Public Function CheckNothing(ByVal Value As Object) As Boolean
 
-        Dim bolTrue As Boolean
-        bolTrue = True
-
         Try
             CheckNothing = True
-            If IsNothing(Value) = bolTrue Then
+            If IsNothing(Value) Then
                 CheckNothing = False
-            ElseIf IsDBNull(Value) = bolTrue Then
+            ElseIf IsDBNull(Value) Then
                 CheckNothing = False
             End If
 

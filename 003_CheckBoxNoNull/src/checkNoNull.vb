@@ -11,10 +11,8 @@ Public Class checkNoNull
     End Get
 
     Set(ByVal Value As Object)
-      Dim TrueFlag As Boolean = True
-
       Try
-        If IsDBNull(Value) = TrueFlag Then
+        If IsDBNull(Value) Then
           mChecked = False
 
         ElseIf Len(Value) = 0 Then
