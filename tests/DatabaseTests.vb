@@ -3,7 +3,7 @@ Imports System.IO
 Imports WinControlFun
 Imports Xunit
 
-' Jobs 2 and 3, against the stand-in SQL Server started here once with Northwind.sql.
+' A customer's region and RunSQLWithDataSet, against the stand-in SQL Server started here once with Northwind.sql.
 Public Class DatabaseTests
 
     Shared Sub New()

@@ -5,7 +5,7 @@ Imports Xunit
 ' Mono's Windows Forms wants one UI thread, so the tests run one at a time.
 <Assembly: CollectionBehavior(DisableTestParallelization:=True)>
 
-' Jobs 1 and 4-8: the real frmMain, shown, driven through its controls as a user does.
+' The real frmMain, shown, driven through its controls as a user does.
 Public Class FormTests
 
     Friend Shared Function ShownForm() As frmMain

@@ -3,7 +3,7 @@ Imports TextBoxNullSupport
 Imports WinControlFun
 Imports Xunit
 
-' Jobs 9-11: the rules the form's jobs rest on.
+' The rules the form rests on: CheckNull, CheckNothing, TextBoxNoNull.text and checkNoNull.Checked.
 Public Class RuleTests
 
     <Fact>
