@@ -7,7 +7,7 @@ Imports Xunit
 Public Class DatabaseTests
 
     Shared Sub New()
-        SqlServer.Server.Start({Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "../../../../002_WinControlFun/src/Northwind.sql")})
+        SqlServer.Server.Start({Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "../../../../WinControlFun/Northwind.sql")})
     End Sub
 
     <Fact>
